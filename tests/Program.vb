@@ -1,0 +1,69 @@
+Imports System.Collections.Concurrent
+Imports System.Threading
+
+''' <summary>
+''' Drives the program's own default forms. Each test body runs on one STA thread, because the
+''' default instances belong to the thread that asks for them, and that thread pumps the messages
+''' that bring the BackgroundWorker's completion back.
+''' </summary>
+Friend Module Program
+
+    Private ReadOnly work As New BlockingCollection(Of Action)
+
+    Sub New()
+        Dim uiThread As New Thread(Sub()
+                                       For Each body In work.GetConsumingEnumerable()
+                                           body()
+                                       Next
+                                   End Sub) With {.IsBackground = True}
+        uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.Start()
+    End Sub
+
+    Sub OnUi(body As Action)
+        Dim failure As Exception = Nothing
+        Using done As New ManualResetEventSlim
+            work.Add(Sub()
+                         Try
+                             body()
+                         Catch ex As Exception
+                             failure = ex
+                         End Try
+                         done.Set()
+                     End Sub)
+            done.Wait()
+        End Using
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    Sub Pump(condition As Func(Of Boolean))
+        Dim limit = Date.Now.AddSeconds(60)
+        Do Until condition()
+            If Date.Now > limit Then Throw New TimeoutException
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Function NewFolder() As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    End Function
+
+    ''' <summary>
+    ''' Points appdata at the folder and shows a new default Form1, as the program's start does, then
+    ''' waits until the run that Form1_Shown starts for the command line has ended.
+    ''' </summary>
+    Function Start(appdata As String) As Form1
+        Environment.SetEnvironmentVariable("appdata", appdata)
+        Dim forms = Global.EasyFolderSnapshot.My.MyProject.Forms
+        forms.Form1 = Nothing
+        forms.Form2 = Nothing
+        Dim form = forms.Form1
+        Dim shown = False
+        AddHandler form.Shown, Sub() shown = True
+        form.Show()
+        Pump(Function() shown AndAlso form.ButtonFolder.Text = form.ButtonFolder.Tag)
+        Return form
+    End Function
+
+End Module
