@@ -55,6 +55,7 @@ Friend Module Program
     ''' </summary>
     Function Start(appdata As String) As Form1
         Environment.SetEnvironmentVariable("appdata", appdata)
+        Thread.CurrentThread.CurrentUICulture = Globalization.CultureInfo.InstalledUICulture
         Dim forms = Global.EasyFolderSnapshot.My.MyProject.Forms
         forms.Form1 = Nothing
         forms.Form2 = Nothing
@@ -64,6 +65,35 @@ Friend Module Program
         form.Show()
         Pump(Function() shown AndAlso form.ButtonFolder.Text = form.ButtonFolder.Tag)
         Return form
+    End Function
+
+    ''' <summary>
+    ''' Raises one of a control's events as the user would, through its protected On… method.
+    ''' </summary>
+    Sub Raise(control As Control, onEvent As String, args As EventArgs)
+        control.GetType().GetMethod(onEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, {args})
+    End Sub
+
+    ''' <summary>
+    ''' Drops the paths on Form1's panel, without opening the reports, and waits until the run ends.
+    ''' </summary>
+    Sub Drop(form As Form1, ParamArray paths As String())
+        form.CheckOpenOnViewer.Checked = False
+        Raise(form.Panel1, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
+        Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
+    End Sub
+
+    ''' <summary>
+    ''' The texts of the folder's reports in the Documents folder, which are deleted once read.
+    ''' </summary>
+    Function TakeReports(folder As String) As String()
+        Dim docs = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Easy Folder Snapshot")
+        Dim files = Directory.GetFiles(docs, Path.GetFileName(folder) & " - *.htm")
+        Dim texts = files.Select(Function(f) File.ReadAllText(f)).ToArray()
+        For Each f In files
+            File.Delete(f)
+        Next
+        Return texts
     End Function
 
 End Module
