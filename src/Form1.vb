@@ -357,7 +357,7 @@ Public Class Form1
     Private Function getShortcutTarget(FolderPath As String) As String
         Dim res As String = ""
         Try
-            Dim wScriptShell = Activator.CreateInstance(Type.GetTypeFromProgID("WScript.Shell"))
+            Dim wScriptShell = CreateObject("WScript.Shell")
             Dim lnkInfo = wScriptShell.CreateShortcut(FolderPath)
             res = lnkInfo.TargetPath
         Catch

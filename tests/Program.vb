@@ -75,10 +75,11 @@ Friend Module Program
     End Sub
 
     ''' <summary>
-    ''' Drops the paths on Form1's panel, without opening the reports, and waits until the run ends.
+    ''' Drops the paths on Form1's panel and waits until the run ends. Reports open only "In IE", since
+    ''' the default viewer can't be started here.
     ''' </summary>
     Sub Drop(form As Form1, ParamArray paths As String())
-        form.CheckOpenOnViewer.Checked = False
+        form.CheckOpenOnViewer.Checked = form.CheckUseIE.Checked
         Raise(form.Panel1, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
         Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
     End Sub
