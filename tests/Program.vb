@@ -79,9 +79,15 @@ Friend Module Program
     ''' the default viewer can't be started here.
     ''' </summary>
     Sub Drop(form As Form1, ParamArray paths As String())
-        form.CheckOpenOnViewer.Checked = form.CheckUseIE.Checked
-        Raise(form.Panel1, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
+        BeginDrop(form, paths)
         Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
+    End Sub
+
+    Sub BeginDrop(form As Form1, paths As String())
+        form.CheckOpenOnViewer.Checked = form.CheckUseIE.Checked
+        Dim drag As New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)
+        Raise(form.Panel1, "OnDragEnter", drag)
+        Raise(form.Panel1, "OnDragDrop", drag)
     End Sub
 
     ''' <summary>
