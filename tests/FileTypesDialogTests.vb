@@ -11,65 +11,59 @@ Public Class FileTypesDialogTests
 
     <Fact>
     Public Sub ResetSortAndUpperCaseEditTheList()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim dialog = OpenDialog(form, form.ButtonSetProgsTypes)
-                 Assert.True(dialog.Visible)
-                 Assert.Equal(Form1.progsFilesTypes & ";", dialog.TextFilesTypes.Text)
-                 dialog.TextFilesTypes.Text = "*.b;*.a"
-                 dialog.ButtonResetTypes.PerformClick()
-                 Assert.Equal(Form1.progsFilesTypes & ";", dialog.TextFilesTypes.Text)
-                 dialog.ButtonSortTypes.PerformClick()
-                 Assert.Equal("*.apk;*.app;*.bat;*.bin;*.cmd;*.com;*.dll;*.exe;*.jar;*.js;*.ps1;*.scr;*.sys;*.vbs;", dialog.TextFilesTypes.Text)
-                 dialog.CheckUpperTypes.Checked = True
-                 Assert.StartsWith("*.APK;*.APP;", dialog.TextFilesTypes.Text)
-                 dialog.CheckUpperTypes.Checked = False
-                 form.Close()
-             End Sub)
+        WithForm(Sub(form)
+                     Dim dialog = OpenDialog(form, form.ButtonSetProgsTypes)
+                     Assert.True(dialog.Visible)
+                     Assert.Equal(Form1.progsFilesTypes & ";", dialog.TextFilesTypes.Text)
+                     dialog.TextFilesTypes.Text = "*.b;*.a"
+                     dialog.ButtonResetTypes.PerformClick()
+                     Assert.Equal(Form1.progsFilesTypes & ";", dialog.TextFilesTypes.Text)
+                     dialog.ButtonSortTypes.PerformClick()
+                     Assert.Equal("*.apk;*.app;*.bat;*.bin;*.cmd;*.com;*.dll;*.exe;*.jar;*.js;*.ps1;*.scr;*.sys;*.vbs;", dialog.TextFilesTypes.Text)
+                     dialog.CheckUpperTypes.Checked = True
+                     Assert.StartsWith("*.APK;*.APP;", dialog.TextFilesTypes.Text)
+                     dialog.CheckUpperTypes.Checked = False
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub OkAndEnterStoreTheLowerCaseListThatTheNextSnapshotUses()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim dialog = OpenDialog(form, form.ButtonSetImageTypes)
-                 dialog.TextFilesTypes.Text = "*.ZIP;*.zip;"
-                 dialog.ButtonOkTypes.PerformClick()
-                 Assert.False(dialog.Visible)
-                 Assert.Equal("*.zip", form.activeImageFilesTypes)
+        WithForm(Sub(form)
+                     Dim dialog = OpenDialog(form, form.ButtonSetImageTypes)
+                     dialog.TextFilesTypes.Text = "*.ZIP;*.zip;"
+                     dialog.ButtonOkTypes.PerformClick()
+                     Assert.False(dialog.Visible)
+                     Assert.Equal("*.zip", form.activeImageFilesTypes)
 
-                 dialog = OpenDialog(form, form.ButtonSetDocsTypes)
-                 dialog.TextFilesTypes.Text = "*.txt;*.md"
-                 Raise(dialog, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-                 Assert.Equal("*.txt;*.md", form.activeDocsFilesTypes)
+                     dialog = OpenDialog(form, form.ButtonSetDocsTypes)
+                     dialog.TextFilesTypes.Text = "*.txt;*.md"
+                     Raise(dialog, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                     Assert.Equal("*.txt;*.md", form.activeDocsFilesTypes)
 
-                 Dim root = NewFolder()
-                 File.WriteAllText(Path.Combine(root, "a.zip"), "")
-                 File.WriteAllText(Path.Combine(root, "b.png"), "")
-                 form.CheckImages.Checked = True
-                 Drop(form, root)
-                 Dim report = Assert.Single(TakeReports(root))
-                 Assert.Contains(">a.zip</a>", report)
-                 Assert.DoesNotContain("b.png", report)
-                 form.Close()
-             End Sub)
+                     Dim root = NewFolder()
+                     File.WriteAllText(Path.Combine(root, "a.zip"), "")
+                     File.WriteAllText(Path.Combine(root, "b.png"), "")
+                     form.CheckImages.Checked = True
+                     Drop(form, root)
+                     Dim report = Assert.Single(TakeReports(root))
+                     Assert.Contains(">a.zip</a>", report)
+                     Assert.DoesNotContain("b.png", report)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub CancelAndEscapeStoreNothing()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim dialog = OpenDialog(form, form.ButtonSetMusicTypes)
-                 dialog.TextFilesTypes.Text = "*.x"
-                 dialog.ButtonCancelTypes.PerformClick()
-                 Assert.False(dialog.Visible)
-                 dialog = OpenDialog(form, form.ButtonSetMusicTypes)
-                 dialog.TextFilesTypes.Text = "*.x"
-                 Raise(dialog, "OnKeyDown", New KeyEventArgs(Keys.Escape))
-                 Assert.False(dialog.Visible)
-                 Assert.Equal(Form1.musicFilesTypes, form.activeMusicFilesTypes)
-                 form.Close()
-             End Sub)
+        WithForm(Sub(form)
+                     Dim dialog = OpenDialog(form, form.ButtonSetMusicTypes)
+                     dialog.TextFilesTypes.Text = "*.x"
+                     dialog.ButtonCancelTypes.PerformClick()
+                     Assert.False(dialog.Visible)
+                     dialog = OpenDialog(form, form.ButtonSetMusicTypes)
+                     dialog.TextFilesTypes.Text = "*.x"
+                     Raise(dialog, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+                     Assert.False(dialog.Visible)
+                     Assert.Equal(Form1.musicFilesTypes, form.activeMusicFilesTypes)
+                 End Sub)
     End Sub
 
 End Class

@@ -68,6 +68,17 @@ Friend Module Program
     End Function
 
     ''' <summary>
+    ''' Runs the body on the UI thread with a new default Form1 that keeps its settings in a new folder.
+    ''' </summary>
+    Sub WithForm(body As Action(Of Form1))
+        OnUi(Sub()
+                 Dim form = Start(NewFolder())
+                 body(form)
+                 form.Close()
+             End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Raises one of a control's events as the user would, through its protected On… method.
     ''' </summary>
     Sub Raise(control As Control, onEvent As String, args As EventArgs)

@@ -26,198 +26,178 @@ Public Class SnapshotTests
 
     <Fact>
     Public Sub DefaultReportNamesEveryFolderAndFileWithCountsDatesAndSizes()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim root = MakeTree()
-                 Dim report = ReportOf(form, root)
-                 ' Header, then the structure section with each folder's file count.
-                 Assert.Contains("Folder: <b>" & Path.GetFileName(root) & "</b>", report)
-                 Assert.Contains("Folders: <b>4</b>", report)
-                 Assert.Contains("Files: <b>4</b>", report)
-                 For Each entry In {"id=""e0"">" & Path.GetFileName(root), "id=""e1"">a", "id=""e2"">b", "id=""e3"">c"}
-                     Assert.Contains(entry, report)
-                 Next
-                 Assert.Contains("id=""e3"">c</a>" & vbLf & "   </span>" & vbLf & "   <span>&nbsp;</span>" & vbLf & "   <span>" & vbLf & "    <b style=""color:DarkGreen;"">(2)</b>", report.Replace(vbCrLf, vbLf))
-                 ' Each folder's block, with its files, dates and sizes.
-                 For Each name In {"top.zip", "pic.png", "note.txt", "doc.pdf"}
-                     Assert.Contains(">" & name & "</a>", report)
-                 Next
-                 Assert.Contains("<h4 id=""f2"">", report)
-                 Assert.Contains("2020-01-02 03:04:05&nbsp;&nbsp;&nbsp;1.50 KB&nbsp;&nbsp;", report)
-                 Assert.Contains("&nbsp;3 B &nbsp;", report)
-                 Assert.Contains("Files: <b style=""color:DarkGreen;"">2</b>", report)
-                 Assert.Contains("Folders: <b style=""color:DarkGreen;"">2</b>", report)
-                 form.Close()
-             End Sub)
+        WithForm(Sub(form)
+                     Dim root = MakeTree()
+                     Dim report = ReportOf(form, root)
+                     ' Header, then the structure section with each folder's file count.
+                     Assert.Contains("Folder: <b>" & Path.GetFileName(root) & "</b>", report)
+                     Assert.Contains("Folders: <b>4</b>", report)
+                     Assert.Contains("Files: <b>4</b>", report)
+                     For Each entry In {"id=""e0"">" & Path.GetFileName(root), "id=""e1"">a", "id=""e2"">b", "id=""e3"">c"}
+                         Assert.Contains(entry, report)
+                     Next
+                     Assert.Contains("id=""e3"">c</a>" & vbLf & "   </span>" & vbLf & "   <span>&nbsp;</span>" & vbLf & "   <span>" & vbLf & "    <b style=""color:DarkGreen;"">(2)</b>", report.Replace(vbCrLf, vbLf))
+                     ' Each folder's block, with its files, dates and sizes.
+                     For Each name In {"top.zip", "pic.png", "note.txt", "doc.pdf"}
+                         Assert.Contains(">" & name & "</a>", report)
+                     Next
+                     Assert.Contains("<h4 id=""f2"">", report)
+                     Assert.Contains("2020-01-02 03:04:05&nbsp;&nbsp;&nbsp;1.50 KB&nbsp;&nbsp;", report)
+                     Assert.Contains("&nbsp;3 B &nbsp;", report)
+                     Assert.Contains("Files: <b style=""color:DarkGreen;"">2</b>", report)
+                     Assert.Contains("Folders: <b style=""color:DarkGreen;"">2</b>", report)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub SeveralDroppedFoldersGiveOneReportEachAndOtherFilesAreSkipped()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim first = MakeTree(), second = MakeTree()
-                 Dim plainFile = Path.Combine(first, "top.zip")
-                 Drop(form, first, second, plainFile)
-                 Assert.Single(TakeReports(first))
-                 Assert.Single(TakeReports(second))
-                 Assert.Empty(TakeReports(plainFile))
-                 form.Close()
-             End Sub)
+        WithForm(Sub(form)
+                     Dim first = MakeTree(), second = MakeTree()
+                     Dim plainFile = Path.Combine(first, "top.zip")
+                     Drop(form, first, second, plainFile)
+                     Assert.Single(TakeReports(first))
+                     Assert.Single(TakeReports(second))
+                     Assert.Empty(TakeReports(plainFile))
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub FileTypesListOnlyTheirFilesAndNoneTickedFallsBackToAllFiles()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim root = MakeTree()
-                 form.RadioFilesTypes.Checked = True
-                 form.CheckImages.Checked = True
-                 form.CheckDocs.Checked = True
-                 Dim report = ReportOf(form, root)
-                 Assert.Contains("File Types: <b>Images, Documents</b>", report)
-                 Assert.Contains(">pic.png</a>", report)
-                 Assert.Contains(">doc.pdf</a>", report)
-                 Assert.DoesNotContain("top.zip", report)
+        WithForm(Sub(form)
+                     Dim root = MakeTree()
+                     form.RadioFilesTypes.Checked = True
+                     form.CheckImages.Checked = True
+                     form.CheckDocs.Checked = True
+                     Dim report = ReportOf(form, root)
+                     Assert.Contains("File Types: <b>Images, Documents</b>", report)
+                     Assert.Contains(">pic.png</a>", report)
+                     Assert.Contains(">doc.pdf</a>", report)
+                     Assert.DoesNotContain("top.zip", report)
 
-                 form.CheckImages.Checked = False
-                 form.CheckDocs.Checked = False
-                 report = ReportOf(form, root)
-                 Assert.True(form.RadioAllFiles.Checked)
-                 Assert.Contains("File Types: <b>All Files</b>", report)
-                 Assert.Contains(">top.zip</a>", report)
-                 form.Close()
-             End Sub)
+                     form.CheckImages.Checked = False
+                     form.CheckDocs.Checked = False
+                     report = ReportOf(form, root)
+                     Assert.True(form.RadioAllFiles.Checked)
+                     Assert.Contains("File Types: <b>All Files</b>", report)
+                     Assert.Contains(">top.zip</a>", report)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub FilePatternsAreNormalisedOnLeavingAndListOnlyMatchingFiles()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 form.RadioFilePattern.Checked = True
-                 For Each typed In {"", "."}
-                     form.TextFilesPattern.Text = typed
+        WithForm(Sub(form)
+                     form.RadioFilePattern.Checked = True
+                     For Each typed In {"", "."}
+                         form.TextFilesPattern.Text = typed
+                         Raise(form.TextFilesPattern, "OnLeave", EventArgs.Empty)
+                         Assert.Equal("*.zip;*.rar;", form.TextFilesPattern.Text)
+                     Next
+                     form.TextFilesPattern.Text = "*.ZIP; *.zip;*.t?t;no|te"
                      Raise(form.TextFilesPattern, "OnLeave", EventArgs.Empty)
-                     Assert.Equal("*.zip;*.rar;", form.TextFilesPattern.Text)
-                 Next
-                 form.TextFilesPattern.Text = "*.ZIP; *.zip;*.t?t;no|te"
-                 Raise(form.TextFilesPattern, "OnLeave", EventArgs.Empty)
-                 Assert.Equal("*.zip;*.t?t;note;", form.TextFilesPattern.Text)
+                     Assert.Equal("*.zip;*.t?t;note;", form.TextFilesPattern.Text)
 
-                 Dim report = ReportOf(form, MakeTree())
-                 Assert.Contains("File Types: <b>Patterns *.zip;*.t?t;note</b>", report)
-                 Assert.Contains(">top.zip</a>", report)
-                 Assert.Contains(">note.txt</a>", report)
-                 Assert.DoesNotContain("pic.png", report)
-                 Assert.DoesNotContain("doc.pdf", report)
-                 form.Close()
-             End Sub)
+                     Dim report = ReportOf(form, MakeTree())
+                     Assert.Contains("File Types: <b>Patterns *.zip;*.t?t;note</b>", report)
+                     Assert.Contains(">top.zip</a>", report)
+                     Assert.Contains(">note.txt</a>", report)
+                     Assert.DoesNotContain("pic.png", report)
+                     Assert.DoesNotContain("doc.pdf", report)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub InOriginalFolderAndOverwriteDecideWhereAndUnderWhichName()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim root = MakeTree()
-                 form.RadioOrigFolder.Checked = True
-                 Drop(form, root)
-                 Dim stamped = Assert.Single(Directory.GetFiles(root, "*.htm"))
-                 Assert.Matches(" - All Files \d{4}-\d\d-\d\d \d\d-\d\d-\d\d\.htm$", stamped)
-                 File.Delete(stamped)
+        WithForm(Sub(form)
+                     Dim root = MakeTree()
+                     form.RadioOrigFolder.Checked = True
+                     Drop(form, root)
+                     Dim stamped = Assert.Single(Directory.GetFiles(root, "*.htm"))
+                     Assert.Matches(" - All Files \d{4}-\d\d-\d\d \d\d-\d\d-\d\d\.htm$", stamped)
+                     File.Delete(stamped)
 
-                 form.CheckOverwrite.Checked = True
-                 Drop(form, root)
-                 Dim named = Path.Combine(root, Path.GetFileName(root) & " - All Files.htm")
-                 File.WriteAllText(named, "old")
-                 Drop(form, root)
-                 Assert.Equal(named, Assert.Single(Directory.GetFiles(root, "*.htm")))
-                 Assert.Contains(">pic.png</a>", File.ReadAllText(named))
-                 form.Close()
-             End Sub)
+                     form.CheckOverwrite.Checked = True
+                     Drop(form, root)
+                     Dim named = Path.Combine(root, Path.GetFileName(root) & " - All Files.htm")
+                     File.WriteAllText(named, "old")
+                     Drop(form, root)
+                     Assert.Equal(named, Assert.Single(Directory.GetFiles(root, "*.htm")))
+                     Assert.Contains(">pic.png</a>", File.ReadAllText(named))
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub DarkThemeSetsTheDarkBodyColours()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim root = MakeTree()
-                 Assert.DoesNotContain("bgcolor", ReportOf(form, root))
-                 form.CheckDarkTheme.Checked = True
-                 Assert.Contains("<body style=""font-family:consolas;"" bgcolor=""#000000"" text=""#E0E0E0""", ReportOf(form, root))
-                 form.Close()
-             End Sub)
+        WithForm(Sub(form)
+                     Dim root = MakeTree()
+                     Assert.DoesNotContain("bgcolor", ReportOf(form, root))
+                     form.CheckDarkTheme.Checked = True
+                     Assert.Contains("<body style=""font-family:consolas;"" bgcolor=""#000000"" text=""#E0E0E0""", ReportOf(form, root))
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub HiddenItemsAreListedAndCountedOnlyWhenShown()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim root = MakeTree()
-                 File.WriteAllText(Path.Combine(root, "c", ".secret.txt"), "")
-                 Directory.CreateDirectory(Path.Combine(root, ".hid"))
-                 Dim report = ReportOf(form, root)
-                 Assert.DoesNotContain(".secret.txt", report)
-                 Assert.DoesNotMatch("href=""#f\d+"" class=""i"">\.hid</a>", report)
-                 Assert.DoesNotContain("Hidden", report)
+        WithForm(Sub(form)
+                     Dim root = MakeTree()
+                     File.WriteAllText(Path.Combine(root, "c", ".secret.txt"), "")
+                     Directory.CreateDirectory(Path.Combine(root, ".hid"))
+                     Dim report = ReportOf(form, root)
+                     Assert.DoesNotContain(".secret.txt", report)
+                     Assert.DoesNotMatch("href=""#f\d+"" class=""i"">\.hid</a>", report)
+                     Assert.DoesNotContain("Hidden", report)
 
-                 form.CheckShowHiddenFiles.Checked = True
-                 report = ReportOf(form, root)
-                 Assert.Contains("<span>(Hidden)</span>" & vbLf & "    <a href=""" & Path.Combine(root, "c", ".secret.txt") & """>.secret.txt</a>", report.Replace(vbCrLf, vbLf))
-                 Assert.Matches("href=""#f\d+"" class=""i"">\.hid</a>", report)
-                 Assert.Contains("Hidden: <b>1</b>", report)
-                 Assert.Contains("Files: <b>5</b>", report)
-                 form.Close()
-             End Sub)
+                     form.CheckShowHiddenFiles.Checked = True
+                     report = ReportOf(form, root)
+                     Assert.Contains("<span>(Hidden)</span>" & vbLf & "    <a href=""" & Path.Combine(root, "c", ".secret.txt") & """>.secret.txt</a>", report.Replace(vbCrLf, vbLf))
+                     Assert.Matches("href=""#f\d+"" class=""i"">\.hid</a>", report)
+                     Assert.Contains("Hidden: <b>1</b>", report)
+                     Assert.Contains("Files: <b>5</b>", report)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub WithoutSubfoldersOnlyTheTopFolderIsReported()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 form.CheckIncludeFolders.Checked = False
-                 Dim report = ReportOf(form, MakeTree())
-                 Assert.Contains("<h4 id=""f0"">", report)
-                 Assert.DoesNotContain("<h4 id=""f1"">", report)
-                 Assert.Contains("Folders: <b>1</b>", report)
-                 Assert.Contains(">top.zip</a>", report)
-                 Assert.DoesNotContain("pic.png", report)
-                 form.Close()
-             End Sub)
+        WithForm(Sub(form)
+                     form.CheckIncludeFolders.Checked = False
+                     Dim report = ReportOf(form, MakeTree())
+                     Assert.Contains("<h4 id=""f0"">", report)
+                     Assert.DoesNotContain("<h4 id=""f1"">", report)
+                     Assert.Contains("Folders: <b>1</b>", report)
+                     Assert.Contains(">top.zip</a>", report)
+                     Assert.DoesNotContain("pic.png", report)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub ExcludeSubfoldersWithoutInterestFilesGreysThemOutAndDropsTheirBlocks()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 form.RadioFilePattern.Checked = True
-                 form.TextFilesPattern.Text = "*.pdf"
-                 form.CheckOnlyFoldsWithFiles.Checked = True
-                 Dim report = ReportOf(form, MakeTree())
-                 Assert.Contains("(Only Folders with the Selected File Types or Patterns)", report)
-                 Assert.Contains("<b style=""color:DimGrey;"">a</b>", report)
-                 Assert.Contains("<b style=""color:DimGrey;"">b</b>", report)
-                 Assert.DoesNotContain("<h4 id=""f1"">", report)
-                 Assert.Contains("<h4 id=""f3"">", report)
-                 Assert.Contains("Folders: <b>1</b>", report)
-                 form.Close()
-             End Sub)
+        WithForm(Sub(form)
+                     form.RadioFilePattern.Checked = True
+                     form.TextFilesPattern.Text = "*.pdf"
+                     form.CheckOnlyFoldsWithFiles.Checked = True
+                     Dim report = ReportOf(form, MakeTree())
+                     Assert.Contains("(Only Folders with the Selected File Types or Patterns)", report)
+                     Assert.Contains("<b style=""color:DimGrey;"">a</b>", report)
+                     Assert.Contains("<b style=""color:DimGrey;"">b</b>", report)
+                     Assert.DoesNotContain("<h4 id=""f1"">", report)
+                     Assert.Contains("<h4 id=""f3"">", report)
+                     Assert.Contains("Folders: <b>1</b>", report)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub StoppedRunWritesNoReportAndRestoresTheButton()
-        OnUi(Sub()
-                 Dim form = Start(NewFolder())
-                 Dim root = NewFolder()
-                 For i = 1 To 300
-                     Directory.CreateDirectory(Path.Combine(root, "d" & i, "e"))
-                 Next
-                 BeginDrop(form, {root})
-                 Assert.Equal("Stop", form.ButtonFolder.Text)
-                 form.ButtonFolder.PerformClick()
-                 Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
-                 Assert.Equal("&Open", form.ButtonFolder.Text)
-                 Assert.Empty(TakeReports(root))
-                 form.Close()
-             End Sub)
+        WithForm(Sub(form)
+                     Dim root = NewFolder()
+                     For i = 1 To 300
+                         Directory.CreateDirectory(Path.Combine(root, "d" & i, "e"))
+                     Next
+                     BeginDrop(form, {root})
+                     Assert.Equal("Stop", form.ButtonFolder.Text)
+                     form.ButtonFolder.PerformClick()
+                     Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
+                     Assert.Equal("&Open", form.ButtonFolder.Text)
+                     Assert.Empty(TakeReports(root))
+                 End Sub)
     End Sub
 
 End Class
