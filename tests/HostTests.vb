@@ -27,7 +27,7 @@ Public Class HostTests
         WithForm(Sub(form)
                      Dim folder = NewFolder()
                      Drop(form, folder)
-                     Dim report = Directory.GetFiles(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Easy Folder Snapshot"), Path.GetFileName(folder) & " - *").Single()
+                     Dim report = Directory.GetFiles(DocsReports, Path.GetFileName(folder) & " - *").Single()
                      Dim log = Path.Combine(NewFolder(), "log")
                      Environment.SetEnvironmentVariable("STUBS_LOG", log)
                      form.ButtonOpenDocs.PerformClick()

@@ -10,6 +10,11 @@ Friend Module Program
 
     Private ReadOnly work As New BlockingCollection(Of Action)
 
+    ''' <summary>
+    ''' Where reports go "In Documents".
+    ''' </summary>
+    Friend ReadOnly DocsReports As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Easy Folder Snapshot")
+
     Sub New()
         Dim uiThread As New Thread(Sub()
                                        For Each body In work.GetConsumingEnumerable()
@@ -105,8 +110,7 @@ Friend Module Program
     ''' The texts of the folder's reports in the Documents folder, which are deleted once read.
     ''' </summary>
     Function TakeReports(folder As String) As String()
-        Dim docs = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Easy Folder Snapshot")
-        Dim files = Directory.GetFiles(docs, Path.GetFileName(folder) & " - *.htm")
+        Dim files = Directory.GetFiles(DocsReports, Path.GetFileName(folder) & " - *.htm")
         Dim texts = files.Select(Function(f) File.ReadAllText(f)).ToArray()
         For Each f In files
             File.Delete(f)
