@@ -44,8 +44,7 @@ Public Class FileTypesDialogTests
                      File.WriteAllText(Path.Combine(root, "a.zip"), "")
                      File.WriteAllText(Path.Combine(root, "b.png"), "")
                      form.CheckImages.Checked = True
-                     Drop(form, root)
-                     Dim report = Assert.Single(TakeReports(root))
+                     Dim report = ReportOf(form, root)
                      Assert.Contains(">a.zip</a>", report)
                      Assert.DoesNotContain("b.png", report)
                  End Sub)

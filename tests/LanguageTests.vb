@@ -16,8 +16,7 @@ Public Class LanguageTests
                  Assert.Equal("Dateitypen", dialog.Text)
 
                  Dim folder = NewFolder()
-                 Drop(form, folder)
-                 Dim report = Assert.Single(TakeReports(folder))
+                 Dim report = ReportOf(form, folder)
                  Assert.Contains("Ordnerstruktur", report)
                  Assert.Contains("Dateitypen: <b>Alle Dateien</b>", report)
                  form.Close()

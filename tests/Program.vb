@@ -107,6 +107,14 @@ Friend Module Program
     End Sub
 
     ''' <summary>
+    ''' Drops the folder and returns the text of its one report in the Documents folder.
+    ''' </summary>
+    Function ReportOf(form As Form1, folder As String) As String
+        Drop(form, folder)
+        Return Assert.Single(TakeReports(folder))
+    End Function
+
+    ''' <summary>
     ''' The texts of the folder's reports in the Documents folder, which are deleted once read.
     ''' </summary>
     Function TakeReports(folder As String) As String()

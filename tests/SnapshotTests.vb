@@ -19,11 +19,6 @@ Public Class SnapshotTests
         Return root
     End Function
 
-    Private Shared Function ReportOf(form As Form1, root As String) As String
-        Drop(form, root)
-        Return Assert.Single(TakeReports(root))
-    End Function
-
     <Fact>
     Public Sub DefaultReportNamesEveryFolderAndFileWithCountsDatesAndSizes()
         WithForm(Sub(form)
