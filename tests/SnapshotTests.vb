@@ -179,6 +179,53 @@ Public Class SnapshotTests
                  End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Clicks Open and, once the modal folder chooser shows, acts on it from the UI thread.
+    ''' </summary>
+    Private Shared Sub ChooseWith(form As Form1, act As Action(Of Form))
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick, Sub()
+                                       Dim chooser = Application.OpenForms.OfType(Of Form).FirstOrDefault(Function(f) f.Modal)
+                                       If chooser Is Nothing Then Exit Sub
+                                       timer.Stop()
+                                       act(chooser)
+                                   End Sub
+            timer.Start()
+            form.ButtonFolder.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpenSnapshotsTheChoosersPathAndCancelStartsNothing()
+        WithForm(Sub(form)
+                     form.CheckOpenOnViewer.Checked = False
+                     Dim folder = NewFolder()
+                     File.WriteAllText(Path.Combine(folder, "a.txt"), "")
+                     ChooseWith(form, Sub(chooser)
+                                          chooser.Controls.OfType(Of TextBox).Single().Text = folder
+                                          chooser.AcceptButton.PerformClick()
+                                      End Sub)
+                     Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
+                     Assert.Contains(">a.txt</a>", Assert.Single(TakeReports(folder)))
+
+                     Dim shown As String = Nothing
+                     ChooseWith(form, Sub(chooser)
+                                          Dim tree = chooser.Controls.OfType(Of TreeView).Single()
+                                          Dim node = tree.Nodes(Path.GetPathRoot(folder))
+                                          For Each part In folder.Substring(node.Name.Length).Split(Path.DirectorySeparatorChar)
+                                              node.Expand()
+                                              node = node.Nodes(Path.Combine(node.Name, part))
+                                          Next
+                                          tree.SelectedNode = node
+                                          shown = chooser.Controls.OfType(Of TextBox).Single().Text
+                                          chooser.CancelButton.PerformClick()
+                                      End Sub)
+                     Assert.Equal(folder, shown)
+                     Assert.Equal(form.ButtonFolder.Tag, form.ButtonFolder.Text)
+                     Assert.Empty(TakeReports(folder))
+                 End Sub)
+    End Sub
+
     <Fact>
     Public Sub StoppedRunWritesNoReportAndRestoresTheButton()
         WithForm(Sub(form)
