@@ -242,4 +242,25 @@ Public Class SnapshotTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub UnwritableReportShowsTheWriteErrorAndTheNextFolderIsStillReported()
+        WithForm(Sub(form)
+                     Dim longName = Directory.CreateDirectory(Path.Combine(NewFolder(), New String("x"c, 240))).FullName
+                     Dim plain = NewFolder()
+                     BeginDrop(form, {longName, plain})
+                     ' The worker shows the box and waits on it.
+                     Dim box As Form = Nothing
+                     Pump(Function()
+                              box = Application.OpenForms.OfType(Of Form).FirstOrDefault(Function(f) f.Text = "Easy Folder Snapshot - Write Snapshot ")
+                              Return box IsNot Nothing
+                          End Function)
+                     Dim message = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box)
+                     Assert.StartsWith("The Snapshot cannot be written to Selected Folder" & vbCrLf, message)
+                     box.Invoke(Sub() box.Close())
+                     Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
+                     Assert.Single(TakeReports(plain))
+                     Assert.Empty(TakeReports(longName))
+                 End Sub)
+    End Sub
+
 End Class

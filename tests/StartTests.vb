@@ -31,4 +31,33 @@ Public Class StartTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub CommandLineFoldersAreEachReportedAndAMissingPathIsSkipped()
+        OnUi(Sub()
+                 Dim appdata = NewFolder()
+                 Dim form = Start(appdata)
+                 form.CheckOpenOnViewer.Checked = False
+                 form.Close()
+                 Dim first = NewFolder(), second = NewFolder(), missing = Path.Combine(NewFolder(), "missing")
+                 File.WriteAllText(Path.Combine(first, "one.txt"), "")
+                 File.WriteAllText(Path.Combine(second, "two.txt"), "")
+                 Dim startInfo As New ProcessStartInfo("mono", $"""{GetType(Form1).Assembly.Location}"" ""{first}"" ""{missing}"" ""{second}""") With {.UseShellExecute = False, .RedirectStandardError = True}
+                 startInfo.EnvironmentVariables("appdata") = appdata
+                 ' The run has ended when the taskbar progress is cleared.
+                 Dim ended = False
+                 Using program = Process.Start(startInfo)
+                     AddHandler program.ErrorDataReceived, Sub(sender, e) ended = ended OrElse e.Data = "taskbar: NoProgress"
+                     program.BeginErrorReadLine()
+                     Try
+                         Pump(Function() ended)
+                     Finally
+                         program.Kill()
+                     End Try
+                 End Using
+                 Assert.Contains(">one.txt</a>", Assert.Single(TakeReports(first)))
+                 Assert.Contains(">two.txt</a>", Assert.Single(TakeReports(second)))
+                 Assert.Empty(TakeReports(missing))
+             End Sub)
+    End Sub
+
 End Class
