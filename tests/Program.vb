@@ -96,6 +96,13 @@ Friend Module Program
     ''' </summary>
     Sub Drop(form As Form1, ParamArray paths As String())
         BeginDrop(form, paths)
+        WaitForRunEnd(form)
+    End Sub
+
+    ''' <summary>
+    ''' Waits until Form1's run has ended, which gives the Open button its caption back.
+    ''' </summary>
+    Sub WaitForRunEnd(form As Form1)
         Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
     End Sub
 

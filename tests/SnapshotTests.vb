@@ -205,7 +205,7 @@ Public Class SnapshotTests
                                           chooser.Controls.OfType(Of TextBox).Single().Text = folder
                                           chooser.AcceptButton.PerformClick()
                                       End Sub)
-                     Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
+                     WaitForRunEnd(form)
                      Assert.Contains(">a.txt</a>", Assert.Single(TakeReports(folder)))
 
                      Dim shown As String = Nothing
@@ -236,7 +236,7 @@ Public Class SnapshotTests
                      BeginDrop(form, {root})
                      Assert.Equal("Stop", form.ButtonFolder.Text)
                      form.ButtonFolder.PerformClick()
-                     Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
+                     WaitForRunEnd(form)
                      Assert.Equal("&Open", form.ButtonFolder.Text)
                      Assert.Empty(TakeReports(root))
                  End Sub)
@@ -257,7 +257,7 @@ Public Class SnapshotTests
                      Dim message = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box)
                      Assert.StartsWith("The Snapshot cannot be written to Selected Folder" & vbCrLf, message)
                      box.Invoke(Sub() box.Close())
-                     Pump(Function() form.ButtonFolder.Text = form.ButtonFolder.Tag)
+                     WaitForRunEnd(form)
                      Assert.Single(TakeReports(plain))
                      Assert.Empty(TakeReports(longName))
                  End Sub)
