@@ -913,7 +913,8 @@ Public Class Form1
     End Sub
 
     Private Sub Panel1_DragDrop(sender As Object, e As DragEventArgs) Handles Panel1.DragDrop
-        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
+        ' While a run is active, a drop starts no second run.
+        If e.Data.GetDataPresent(DataFormats.FileDrop) AndAlso Not processFolder Then
             ButtonFolder.Focus()
             Dim filePaths() As String
             filePaths = CType(e.Data.GetData(DataFormats.FileDrop), String())

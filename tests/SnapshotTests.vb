@@ -53,6 +53,16 @@ Public Class SnapshotTests
                      Assert.Single(TakeReports(first))
                      Assert.Single(TakeReports(second))
                      Assert.Empty(TakeReports(plainFile))
+                     ' A drop while a run is on starts nothing, and the run ends only when its own
+                     ' folders are done.
+                     Dim busy = NewFolder()
+                     For i = 1 To 300
+                         Directory.CreateDirectory(Path.Combine(busy, "d" & i))
+                     Next
+                     BeginDrop(form, {busy})
+                     Drop(form, first)
+                     Assert.Single(TakeReports(busy))
+                     Assert.Empty(TakeReports(first))
                  End Sub)
     End Sub
 
