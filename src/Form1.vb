@@ -1252,7 +1252,8 @@ Public Class Form1
                 Dim normalFilesList As List(Of String) = My.Computer.FileSystem.GetFiles(initialPathFolder, FileIO.SearchOption.SearchTopLevelOnly, localFilesPattern.Split(";"c)).ToList
                 normalFilesList.Sort()
                 filesNormalLists(pathListIndex) = normalFilesList
-                filesNormalCounts(pathListIndex) = normalFilesList.Count
+                ' Counts only the files that are listed, so hidden ones count only when shown.
+                filesNormalCounts(pathListIndex) = normalFilesList.Where(Function(f) showHiddenFilesFolds OrElse Not New IO.FileInfo(f).Attributes.HasFlag(IO.FileAttributes.Hidden)).Count
             Catch
             End Try
         Next
