@@ -87,8 +87,8 @@ Public Class Form1
 
     Dim appName As String = "Easy Folder Snapshot"
     ''' <summary>
-    ''' Keeps only the text before the first "_". For example, "Hidden_File" gives "Hidden". The
-    ''' resource texts at 766 are cut the same way.
+    ''' Keeps only the text before the first "_". For example, "Hidden_File" gives "Hidden".
+    ''' localizeTexts cuts the resource texts the same way.
     ''' </summary>
     Dim hiddenFile As String = "Hidden_File".Split("_"c)(0)
     Dim hiddenFold As String = "Hidden_Fold".Split("_"c)(0)
@@ -114,8 +114,8 @@ Public Class Form1
         {"pt-BR", "Português (Br)"}
         }
     ''' <summary>
-    ''' Each display name here must also be a key of IdiomsCulturesNames (1184). "pt" resolves to
-    ''' pt-PT.
+    ''' Each display name here must also be a key of IdiomsCulturesNames, where localizeApplication
+    ''' looks it up. "pt" resolves to pt-PT.
     ''' </summary>
     Friend NeutralCulturesNamesIdioms As New Dictionary(Of String, String) From {
         {"de", "Deutsch"},
@@ -140,8 +140,8 @@ Public Class Form1
     Dim ttUcWriteSnapshot As String = "Write Snapshot"
     Dim ttUcFoldersList As String = "Folders List"
     ''' <summary>
-    ''' These are anchor prefixes. They must match the literal "f" id at 1866 and the "e" id at
-    ''' 1927, so localizeTexts resets them to the same values instead of translating them.
+    ''' These are the anchor prefixes of the report's ids and links, so localizeTexts resets them
+    ''' to the same values instead of translating them.
     ''' </summary>
     Dim ttLcF0 As String = "f0"
     Dim ttLcF As String = "f"
@@ -259,7 +259,7 @@ Public Class Form1
 
     Friend Sub localizeTexts()
 
-        ' Reads resources for CurrentUICulture, so it must run after 1201.
+        ' Reads resources for CurrentUICulture, so it must run after reloadAppLocalization sets it.
         appName = "Easy Folder Snapshot"
         hiddenFile = My.Resources.WorldTexts.wttUcHidden_file.Split("_"c)(0)
         hiddenFold = My.Resources.WorldTexts.wttUcHidden_fold.Split("_"c)(0)
@@ -971,8 +971,8 @@ Public Class Form1
             parsSnapshot.FilesPattern = parsSnapshot.FilesPattern.TrimEnd(";")
             parsSnapshot.FilesPatternDesc = parsSnapshot.FilesPatternDesc.TrimEnd(" "c, ","c)
 
-            ' If no type is checked, this switches to All Files. The check at 1416 then sets "*",
-            ' so it must stay after this block.
+            ' If no type is checked, this switches to All Files. The All Files check below then
+            ' sets "*", so it must stay after this block.
             If parsSnapshot.FilesPattern = "" Then
                 RadioAllFiles.Checked = True
             End If
@@ -1206,8 +1206,6 @@ Public Class Form1
         Dim numSpaces As Integer
 
 
-        ' Find Marks
-
         ' Folders Lists
         Dim liFolsList As New List(Of XElement)
         liFolsList.Add(New XElement("h3", ttUcFoldersList))
@@ -1218,8 +1216,8 @@ Public Class Form1
         numHidFile = 0          ' Initialize Hidden Files Number 
 
         ' These arrays are parallel to pathsList by index. When a listing throws, its entry stays
-        ' Nothing or 0. A Nothing folder list then throws inside the Try at 1753, which leaves
-        ' that section empty.
+        ' Nothing or 0. A Nothing folder list then throws inside the Try of the second pass,
+        ' which leaves that section empty.
         Dim foldsNormalLists(pathsList.Count - 1) As List(Of String)
         Dim filesNormalLists(pathsList.Count - 1) As List(Of String)
         Dim filesNormalCounts(pathsList.Count - 1) As Integer
@@ -1367,8 +1365,7 @@ Public Class Form1
             liFoldL.Add(New XElement("span", nbspsList))
             liFoldL.Add(New XElement("span", xeFold))
             ' The "↑↑" link jumps to the "e" id on this folder's entry in the structure section.
-            ' That id is missing only for filtered-out folders, and their block is not emitted
-            ' (1864).
+            ' That id is missing only for filtered-out folders, and their block is not emitted.
             liFoldL.Add(New XElement("span", New XEntity("nbsp"), New XElement("a", "↑↑", New XAttribute("href", "#" & ttLcE + pathListIndex.ToString))))
             liFoldL.Add(New XElement("br"))
 
@@ -1498,7 +1495,7 @@ Public Class Form1
             ' structure section still lists every folder.
             If (Not onlyFoldsWithFiles) OrElse numTotFileThisLoop > 0 Then
 
-                Dim elSndH As New XElement("h4", liFoldL, New XAttribute("id", "f" + pathListIndex.ToString))
+                Dim elSndH As New XElement("h4", liFoldL, New XAttribute("id", ttLcF + pathListIndex.ToString))
                 Dim elFoldsDetails As New XElement("p", liFoldR)
                 Dim elFilesDetails As New XElement("p", liFileR)
                 Dim mainDiv = New XElement("div", elSndH, elFoldsDetails, elFilesDetails)
@@ -1508,7 +1505,7 @@ Public Class Form1
 
             End If
 
-            ' numTotFold counts only emitted blocks. It also feeds the "#n" label at 1672 and the
+            ' numTotFold counts only emitted blocks. It also feeds each block's "#n" label and the
             ' header total.
             If onlyFoldsWithFiles Then
                 If numTotFileThisLoop > 0 Then
@@ -1561,7 +1558,7 @@ Public Class Form1
                 xe = New XElement("b", IO.Path.GetFileName(relPath), New XAttribute("style", If(darkTheme, "color:Grey;", "color:DimGrey;")))
                 hasLinkFiles = False
             Else
-                xe = New XElement("a", IO.Path.GetFileName(relPath), New XAttribute("href", "#" & ttLcF + pathIndex.ToString), New XAttribute("class", "i"), New XAttribute("id", "e" + pathIndex.ToString))
+                xe = New XElement("a", IO.Path.GetFileName(relPath), New XAttribute("href", "#" & ttLcF + pathIndex.ToString), New XAttribute("class", "i"), New XAttribute("id", ttLcE + pathIndex.ToString))
                 hasLinkFiles = (filesNormalCounts(pathIndex) > 0)
             End If
 
@@ -1673,7 +1670,7 @@ New XAttribute("alink", "#E08060")
         Dim docFull As New XDocument(New XDocumentType("html", Nothing, Nothing, Nothing), htmlDoc)
 
         ' Without the declaration, an XmlWriter over a StringBuilder would announce UTF-16.
-        ' File.WriteAllText writes UTF-8, which matches the meta charset at 2028.
+        ' File.WriteAllText writes UTF-8, which matches the meta charset in the head.
         Dim setts As New XmlWriterSettings() With {
             .OmitXmlDeclaration = True,
             .Indent = True,
