@@ -83,15 +83,15 @@ Public Class Form2
         'setting type files default to set...
         Select Case curSetType
             Case setType.Img
-                typesList = "*.jpg;*.png;*.bmp;*.gif;*.tif;*.ico;*.jpe;*.jpeg;*.jfif;*.tiff;*.jps;*.mpo;*.pns;*.cur;*.dib;*.emf;*.rle;*.wdp;*.wmf"
+                typesList = Form1.imageFilesTypes
             Case setType.Mus
-                typesList = "*.mp3;*.wma;*.wav;*.flac;*.mid;*.m4a;*.m3a;*.m2a;*.m1a;*.mka;*.snd;*.au;*.aac;*.aif;*.aiff;*.aifc;*.adt;*.adts;*.mp2;*.mp1;*.rmi;*.ogg;*.oga;*.midi;*.ape;*.mpc;*.opus;*.wv"
+                typesList = Form1.musicFilesTypes
             Case setType.Vid
-                typesList = "*.dv;*.mp4;*.wmv;*.mpg;*.avi;*.mts;*.mkv;*.mov;*.flv;*.vob;*.ogv;*.3gp;*.3g2;*.mp4s;*.wmvs;*.mpgs;*.avis;*.avs;*.m2ts;*.mk3d;*.m4v;*.mp4v;*.asf;*.m2t;*.ts;*.tts;*.wtv;*.mpeg;*.m1v;*.m2v;*.mod;*.mpa;*.mpe;*.webm;*.f4v;*.ogm;*.3gp2;*.3gpp;*.mxf;*.ivf;*.evo;*.hdmov;*.qt;*.rm;*.video"
+                typesList = Form1.videoFilesTypes
             Case setType.Doc
-                typesList = "*.doc;*.dot;*.docm;*.docx;*.dotm;*.dotx;*.xls;*.xla;*.xlm;*.xlt;*.xlw;*.xlam;*.xlsb;*.xlsm;*.xlsx;*.xltm;*.xltx;*.ppt;*.pptm;*.pptx;*.pot;*.potx;*.pps;*.ppsx;*.odf;*.ods;*.odt;*.ott;*.sdd;*.sdw;*.sxw;*.mdb;*.mde;*.accdb;*.accde;*.dbf;*.iqy;*.dqy;*.oqy;*.rqy;*.abw;*.aww;*.chm;*.cnt;*.djvu;*.epub;*.ind;*.indd;*.mpp;*.pub;*.opx;*.snp;*.tpl;*.vsd;*.wpd;*.wps;*.wri;*.htm;*.html;*.mht;*.mhtml;*.xml;*.pdf;*.rtf;*.ps;*.oxps;*.xps;*.txt;*.asc;*.csv;*.log;*.srt;*.prn;*.psd;*.svg;*.ai"
+                typesList = Form1.docsFilesTypes
             Case setType.Prog
-                typesList = "*.exe;*.dll;*.bat;*.ps1;*.vbs;*.sys;*.cmd;*.com;*.jar;*.js;*.apk;*.app;*.bin;*.scr"
+                typesList = Form1.progsFilesTypes
         End Select
 
         With TextFilesTypes
