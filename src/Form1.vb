@@ -812,8 +812,8 @@ Public Class Form1
             Exit Sub
         End If
 
-        Dim total = ttUcSelectFolder + "  " + ttLcOr + Chr(13) + Chr(10) + ttUcPastePathIntoTheTextBoxBelow
-        Dim selectedPath As String = BrowseForFolderCls.BrowseForFolder(Handle.ToInt32(), total)
+        Dim title = ttUcSelectFolder + "  " + ttLcOr + Chr(13) + Chr(10) + ttUcPastePathIntoTheTextBoxBelow
+        Dim selectedPath As String = BrowseForFolderCls.BrowseForFolder(Handle.ToInt32(), title)
 
         ' An empty result starts nothing. VB compares Nothing equal to "".
         If selectedPath <> "" Then
@@ -1153,8 +1153,8 @@ Public Class Form1
 
     Private Sub snapshotWriteError(ex As Exception)
         Dim msg = ttUcTheSnapsCannoBeWrittToSelected + vbCrLf + ttLcMaybeNoWritePermiReadFoldeEtc + vbCrLf + vbCrLf + ex.Message
-        Dim tit = appName + " - " + ttUcWriteSnapshot + " "
-        MsgBox(msg, MsgBoxStyle.Critical, tit)
+        Dim title = appName + " - " + ttUcWriteSnapshot + " "
+        MsgBox(msg, MsgBoxStyle.Critical, title)
     End Sub
 
     ''' <summary>
@@ -1495,10 +1495,10 @@ Public Class Form1
             ' structure section still lists every folder.
             If (Not onlyFoldsWithFiles) OrElse numTotFileThisLoop > 0 Then
 
-                Dim elSndH As New XElement("h4", liFoldL, New XAttribute("id", ttLcF + pathListIndex.ToString))
+                Dim elFoldHeading As New XElement("h4", liFoldL, New XAttribute("id", ttLcF + pathListIndex.ToString))
                 Dim elFoldsDetails As New XElement("p", liFoldR)
                 Dim elFilesDetails As New XElement("p", liFileR)
-                Dim mainDiv = New XElement("div", elSndH, elFoldsDetails, elFilesDetails)
+                Dim mainDiv = New XElement("div", elFoldHeading, elFoldsDetails, elFilesDetails)
 
                 liFolsList.Add(mainDiv)
                 liFolsList.Add(New XElement("hr"))
@@ -1610,7 +1610,7 @@ Public Class Form1
         If onlyFoldsWithFiles Then
             xeWarn = New XElement("span", New XEntity("nbsp"), New XEntity("nbsp"), New XText(ttUcOnlyFoldeWithTheSelecFileTypes))
         Else
-            ' Nothing entries in LINQ to XML content are ignored, so adding xeWarn or bgcolor as
+            ' Nothing entries in LINQ to XML content are ignored, so adding xeWarn or bodyColors as
             ' Nothing emits nothing.
             xeWarn = Nothing
         End If
@@ -1630,14 +1630,14 @@ Public Class Form1
 
         liHeader.Add(New XElement("hr"))
 
-        Dim res As New XAttribute("style", If(darkTheme, "color:Gainsboro;", "color:Navy;"))
-        Dim mainDivHeader = New XElement("div", liHeader, res)
+        Dim headerStyle As New XAttribute("style", If(darkTheme, "color:Gainsboro;", "color:Navy;"))
+        Dim mainDivHeader = New XElement("div", liHeader, headerStyle)
 
         Dim style As New XAttribute("style", "font-family:consolas;")
 
-        Dim bgcolor() As XAttribute
+        Dim bodyColors() As XAttribute
         If darkTheme Then
-            bgcolor = {
+            bodyColors = {
 New XAttribute("bgcolor", "#000000"),
 New XAttribute("text", "#E0E0E0"),
 New XAttribute("link", "#40A0E0"),
@@ -1645,11 +1645,11 @@ New XAttribute("vlink", "#A070A0"),
 New XAttribute("alink", "#E08060")
                 }
         Else
-            bgcolor = Nothing
+            bodyColors = Nothing
         End If
 
 
-        Dim bodyHtml = New XElement("body", mainDivHeader, detailFolders, liFolsList, style, bgcolor)
+        Dim bodyHtml = New XElement("body", mainDivHeader, detailFolders, liFolsList, style, bodyColors)
 
         Dim styleType As New XAttribute("type", "text/css")
 
@@ -1660,11 +1660,11 @@ New XAttribute("alink", "#E08060")
             aStyle = New XElement("style", "a{font-weight:normal;text-decoration:none;} a:hover{font-weight:bold;} .i{font-weight:bold;text-decoration:none;} .i:hover{font-weight:normal;}", styleType)
         End If
 
-        Dim h3Title As New XElement("title", folderShortName & " - " & filesPatternDesc)
+        Dim htmlTitle As New XElement("title", folderShortName & " - " & filesPatternDesc)
         Dim charsetAttrs As New XAttribute("charset", "UTF-8")
         Dim meta As New XElement("meta", charsetAttrs)
 
-        Dim header As New XElement("head", meta, h3Title, aStyle)
+        Dim header As New XElement("head", meta, htmlTitle, aStyle)
 
         Dim htmlDoc As New XElement("html", header, bodyHtml)
         Dim docFull As New XDocument(New XDocumentType("html", Nothing, Nothing, Nothing), htmlDoc)
@@ -1707,10 +1707,10 @@ New XAttribute("alink", "#E08060")
     ''' Like labelsForm, but also pads after the number to numFieldCols. For example, "123" gets 4
     ''' nbsp, so the text that follows starts at the same column.
     ''' </summary>
-    Private Function labelsFormData(tag As String, labellText As String, dataText As String, Optional xe2 As XElement = Nothing) As XElement()
+    Private Function labelsFormData(tag As String, labelText As String, dataText As String, Optional xe2 As XElement = Nothing) As XElement()
 
         Dim nbsps As New List(Of XEntity)
-        For xx As Integer = 1 To (headFieldCols - labellText.Length)
+        For xx As Integer = 1 To (headFieldCols - labelText.Length)
             nbsps.Add(New XEntity("nbsp"))
         Next
         Dim nbsps2 As New List(Of XEntity)
@@ -1720,7 +1720,7 @@ New XAttribute("alink", "#E08060")
 
         Return {
 New XElement(tag, nbsps),
-New XElement(tag, New XText(labellText), New XElement("b", dataText), nbsps2, xe2)
+New XElement(tag, New XText(labelText), New XElement("b", dataText), nbsps2, xe2)
             }
     End Function
 
@@ -1729,7 +1729,7 @@ New XElement(tag, New XText(labellText), New XElement("b", dataText), nbsps2, xe
     ''' Walks the tree with an explicit stack instead of recursion, so deep trees cannot exhaust the
     ''' call stack. The order it returns is stack order, and the caller sorts it.
     ''' </summary>
-    Private Function getAllSubFoldersSync(inititalPath As String) As List(Of String)
+    Private Function getAllSubFoldersSync(initialPath As String) As List(Of String)
 
         Dim resultFolders As New List(Of String)
         Dim fInfo As IO.FileInfo
@@ -1737,15 +1737,15 @@ New XElement(tag, New XText(labellText), New XElement("b", dataText), nbsps2, xe
 
         ' A root is added without the attribute check used for other folders, and only its
         ' children are filtered. The comparison ignores case.
-        If IO.Path.GetPathRoot(inititalPath).ToUpper() = inititalPath.ToUpper() Then
+        If IO.Path.GetPathRoot(initialPath).ToUpper() = initialPath.ToUpper() Then
             ' Is a root directory
-            resultFolders.Add(inititalPath)
-            Dim firstFolderNames As List(Of String) = getNormalFolders(inititalPath)
+            resultFolders.Add(initialPath)
+            Dim firstFolderNames As List(Of String) = getNormalFolders(initialPath)
             For Each folderName As String In firstFolderNames
                 folderNames.Push(folderName)
             Next
         Else
-            folderNames.Push(inititalPath)
+            folderNames.Push(initialPath)
         End If
 
         While folderNames.Count > 0
@@ -1796,9 +1796,9 @@ New XElement(tag, New XText(labellText), New XElement("b", dataText), nbsps2, xe
     ''' </summary>
     Private Function showBytesAdj(bytes As Double) As String
 
-        ' K is the current culture's decimal separator, taken from 0.5 converted to text. It is
-        ' turned back into "." at the end, so sizes read the same in every language.
-        Dim K As String = Mid(0.5, 2, 1)
+        ' The current culture's decimal separator, taken from 0.5 converted to text. It is turned
+        ' back into "." at the end, so sizes read the same in every language.
+        Dim decimalSeparator As String = Mid(0.5, 2, 1)
         Dim nSize As Double = 0.00341
         Dim strOut As String = "-"
         Select Case Sign(bytes)
@@ -1818,7 +1818,7 @@ New XElement(tag, New XText(labellText), New XElement("b", dataText), nbsps2, xe
                 If sz <= UBound(arrSizes) Then strOut = outNumber.ToString(strFormat) + " " + arrSizes(CInt(sz))
         End Select
 
-        strOut = Replace(strOut, K, ".")
+        strOut = Replace(strOut, decimalSeparator, ".")
         showBytesAdj = strOut
 
     End Function
