@@ -766,7 +766,7 @@ Public Class Form1
     End Sub
 
     Private Sub updateTooltips()
-        ToolTip1.SetToolTip(ButtonSettings, ttUcOptions + Chr(13) + Chr(10) + ttUcCtrlalt)
+        ToolTip1.SetToolTip(ButtonSettings, ttUcOptions + vbCrLf + ttUcCtrlalt)
         ToolTip1.SetToolTip(ButtonOpenDocs, ttUcOpenFolder)
         ToolTip1.SetToolTip(CheckUseIE, ttUcOpenInInterExplorer)
         ' Stores the localized caption so RunWorkerCompleted can restore it after the button has
@@ -812,7 +812,7 @@ Public Class Form1
             Exit Sub
         End If
 
-        Dim title = ttUcSelectFolder + "  " + ttLcOr + Chr(13) + Chr(10) + ttUcPastePathIntoTheTextBoxBelow
+        Dim title = ttUcSelectFolder + "  " + ttLcOr + vbCrLf + ttUcPastePathIntoTheTextBoxBelow
         Dim selectedPath As String = BrowseForFolderCls.BrowseForFolder(Handle.ToInt32(), title)
 
         ' An empty result starts nothing. VB compares Nothing equal to "".
@@ -1196,9 +1196,6 @@ Public Class Form1
         End If
 
 
-        Dim localFilesPattern As String = filesPattern
-        Dim localFilesPatternDesc = filesPatternDesc
-
         Dim numTotFold, numHidFold, numTotFile, numHidFile As Integer
         Dim numTotFoldThisLoop, numHidFoldThisLoop, numTotFileThisLoop, numHidFileThisLoop As Integer
         Dim folderNameShow, fileTimeStamp As String
@@ -1247,7 +1244,7 @@ Public Class Form1
             End Try
 
             Try
-                Dim normalFilesList As List(Of String) = My.Computer.FileSystem.GetFiles(initialPathFolder, FileIO.SearchOption.SearchTopLevelOnly, localFilesPattern.Split(";"c)).ToList
+                Dim normalFilesList As List(Of String) = My.Computer.FileSystem.GetFiles(initialPathFolder, FileIO.SearchOption.SearchTopLevelOnly, filesPattern.Split(";"c)).ToList
                 normalFilesList.Sort()
                 filesNormalLists(pathListIndex) = normalFilesList
                 ' Counts only the files that are listed, so hidden ones count only when shown.
@@ -1604,7 +1601,7 @@ Public Class Form1
         liHeader.AddRange(labelsForm("span", ttUcDate & ": ", New XElement("b", reportDate.ToString(dateTimeFormat, InvariantCulture))))
         liHeader.Add(New XElement("br"))
         liHeader.Add(New XElement("br"))
-        liHeader.AddRange(labelsForm("span", ttUcFileTypes & ": ", New XElement("b", localFilesPatternDesc)))
+        liHeader.AddRange(labelsForm("span", ttUcFileTypes & ": ", New XElement("b", filesPatternDesc)))
         liHeader.Add(New XElement("br"))
         Dim xeWarn As XElement
         If onlyFoldsWithFiles Then
@@ -1815,7 +1812,7 @@ New XElement(tag, New XText(labelText), New XElement("b", dataText), nbsps2, xe2
                 Dim outNumber As Double = bytes / Math.Pow(1024, sz)
                 ' Bytes show no decimals, values under 10 show two, and larger ones show one.
                 Dim strFormat As String = If(sz > 0, If(outNumber < 10, "0.00", "0.0"), "0")
-                If sz <= UBound(arrSizes) Then strOut = outNumber.ToString(strFormat) + " " + arrSizes(CInt(sz))
+                If sz <= UBound(arrSizes) Then strOut = outNumber.ToString(strFormat) + " " + arrSizes(sz)
         End Select
 
         strOut = Replace(strOut, decimalSeparator, ".")
