@@ -1,6 +1,5 @@
 Imports System.Xml
 Imports System.Xml.Linq
-Imports Microsoft.WindowsAPICodePack
 
 
 Public Class Form2
