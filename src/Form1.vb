@@ -1689,14 +1689,14 @@ New XAttribute("alink", "#E08060")
     ''' headFieldCols columns. For example, "Path: " is 6 characters and gets 16 nbsp. Labels of 22
     ''' characters or more get no padding.
     ''' </summary>
-    Private Function labelsForm(tag As String, _text As String, xe1 As XElement, Optional xe2 As XElement = Nothing) As XElement()
+    Private Function labelsForm(tag As String, labelText As String, xe1 As XElement, Optional xe2 As XElement = Nothing) As XElement()
         Dim nbsps As New List(Of XEntity)
-        For xx As Integer = 1 To (headFieldCols - Len(_text))
+        For xx As Integer = 1 To (headFieldCols - Len(labelText))
             nbsps.Add(New XEntity("nbsp"))
         Next
         Return {
             New XElement(tag, nbsps),
-            New XElement(tag, New XText(_text), xe1, xe2)
+            New XElement(tag, New XText(labelText), xe1, xe2)
         }
     End Function
 
